@@ -1,3 +1,5 @@
+extern alias Part004;
+
 using System;
 using System.ComponentModel;
 using System.Diagnostics;
@@ -52,9 +54,9 @@ public sealed class ConverterForm : Form
 
 	private Font fntBold;
 
-	private CaptureDevice port = new CaptureDevice();
+	private Part004::SerialPortHandler port = new Part004::SerialPortHandler();
 
-	private IniSettings ini = new IniSettings();
+	private IniFile ini = new IniFile();
 
 	private StringBuilder strbldr = new StringBuilder();
 
@@ -218,16 +220,16 @@ public sealed class ConverterForm : Form
 		// indices.
 		cbPort.Items.Add(ResourceStrings.GetString(1342877390));
 		// Probes numbers 1 to 256 and closes each one found, so the list holds only numbers for
-		// which comm_port_exists reported true at startup.
+		// which Open reported true at startup.
 		for (int i = 1; i <= 256; i++)
 		{
-			port.set_portid(i);
-			if (port.comm_port_exists())
+			port.PortNumber(i);
+			if (port.Open())
 			{
 				// cbRun_CheckedChanged reads the port number with Substring(3), so this prefix
 				// must stay exactly three characters long.
 				cbPort.Items.Add(ResourceStrings.GetString(1342877371) + i);
-				port.close_comm_port();
+				port.Close();
 			}
 		}
 		cbPort.SelectedIndex = 0;
@@ -393,13 +395,13 @@ public sealed class ConverterForm : Form
 	/// </summary>
 	private void comm_monitor()
 	{
-		long num = 10000000L / port.bps2tpus();
+		long num = 10000000L / port.BaudRate();
 		while (blRunning)
 		{
 			Application.DoEvents();
 			if (btTxdBuffer != null)
 			{
-				port.send_data(btTxdBuffer);
+				port.Write(btTxdBuffer);
 				// Clearing after the send lets btSendTxd_Click start a fresh queue. Clicks handled
 				// during DoEvents append to the pending array instead of replacing it.
 				btTxdBuffer = null;
@@ -410,9 +412,9 @@ public sealed class ConverterForm : Form
 			}
 			// blRunning is checked again because the DoEvents above may already have run the stop
 			// handler and closed the port.
-			if (port.get_rxdcnt() > 0 && blRunning)
+			if (port.InputQueueLength() > 0 && blRunning)
 			{
-				byte[] array = port.get_rxdata();
+				byte[] array = port.ReadAvailable();
 				string txd = byte2str(array, intRxdFmt, eol: true);
 				if (blEcho)
 				{
@@ -703,27 +705,27 @@ public sealed class ConverterForm : Form
 			// Any unparsable value or out-of-range index throws, and the catch skips the remaining
 			// reads. Later controls then keep the defaults from init_comm_controls, while earlier
 			// ones keep their loaded values.
-			cbPort.SelectedIndex = int.Parse(ini.read_ini(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876455), ResourceStrings.GetString(1342876444)));
-			cbEolTxd.SelectedIndex = int.Parse(ini.read_ini(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876436), ResourceStrings.GetString(1342876444)));
-			cbFormatTxd.SelectedIndex = int.Parse(ini.read_ini(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876420), ResourceStrings.GetString(1342876444)));
-			cbFormatRxd.SelectedIndex = int.Parse(ini.read_ini(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876400), ResourceStrings.GetString(1342876444)));
+			cbPort.SelectedIndex = int.Parse(ini.ReadValue(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876455), ResourceStrings.GetString(1342876444)));
+			cbEolTxd.SelectedIndex = int.Parse(ini.ReadValue(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876436), ResourceStrings.GetString(1342876444)));
+			cbFormatTxd.SelectedIndex = int.Parse(ini.ReadValue(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876420), ResourceStrings.GetString(1342876444)));
+			cbFormatRxd.SelectedIndex = int.Parse(ini.ReadValue(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876400), ResourceStrings.GetString(1342876444)));
 			string mode = SessionState.ModelName;
 			if (mode == ResourceStrings.GetString(1342877205) || mode == ResourceStrings.GetString(1342877182))
 			{
-				cbBaud.SelectedIndex = int.Parse(ini.read_ini(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876396), ResourceStrings.GetString(1342876381)));
-				cbDataBits.SelectedIndex = int.Parse(ini.read_ini(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876372), ResourceStrings.GetString(1342876941)));
-				cbParity.SelectedIndex = int.Parse(ini.read_ini(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876357), ResourceStrings.GetString(1342876444)));
-				cbStopBits.SelectedIndex = int.Parse(ini.read_ini(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876336), ResourceStrings.GetString(1342876444)));
-				cbFlow.SelectedIndex = int.Parse(ini.read_ini(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876321), ResourceStrings.GetString(1342876444)));
-				cbTimeout.SelectedIndex = int.Parse(ini.read_ini(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876311), ResourceStrings.GetString(1342876289)));
+				cbBaud.SelectedIndex = int.Parse(ini.ReadValue(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876396), ResourceStrings.GetString(1342876381)));
+				cbDataBits.SelectedIndex = int.Parse(ini.ReadValue(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876372), ResourceStrings.GetString(1342876941)));
+				cbParity.SelectedIndex = int.Parse(ini.ReadValue(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876357), ResourceStrings.GetString(1342876444)));
+				cbStopBits.SelectedIndex = int.Parse(ini.ReadValue(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876336), ResourceStrings.GetString(1342876444)));
+				cbFlow.SelectedIndex = int.Parse(ini.ReadValue(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876321), ResourceStrings.GetString(1342876444)));
+				cbTimeout.SelectedIndex = int.Parse(ini.ReadValue(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876311), ResourceStrings.GetString(1342876289)));
 			}
 			string mode2 = SessionState.ModelName;
 			if (mode2 == ResourceStrings.GetString(1342877182))
 			{
-				cbTarget.SelectedIndex = int.Parse(ini.read_ini(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876281), ResourceStrings.GetString(1342876444)));
-				cbCtrlCode.SelectedIndex = int.Parse(ini.read_ini(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876276), ResourceStrings.GetString(1342876444)));
-				cbDataCode.SelectedIndex = int.Parse(ini.read_ini(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876258), ResourceStrings.GetString(1342876248)));
-				cbEolCode.SelectedIndex = int.Parse(ini.read_ini(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876246), ResourceStrings.GetString(1342876444)));
+				cbTarget.SelectedIndex = int.Parse(ini.ReadValue(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876281), ResourceStrings.GetString(1342876444)));
+				cbCtrlCode.SelectedIndex = int.Parse(ini.ReadValue(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876276), ResourceStrings.GetString(1342876444)));
+				cbDataCode.SelectedIndex = int.Parse(ini.ReadValue(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876258), ResourceStrings.GetString(1342876248)));
+				cbEolCode.SelectedIndex = int.Parse(ini.ReadValue(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876246), ResourceStrings.GetString(1342876444)));
 			}
 		}
 		catch
@@ -752,29 +754,29 @@ public sealed class ConverterForm : Form
 		cbRun.Checked = false;
 		// Settings are stored as list positions, so reordering or inserting combo items changes
 		// what a saved file selects. These keys must match the ones read in ConverterForm_Load.
-		ini.write_ini(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876455), cbPort.SelectedIndex.ToString());
-		ini.write_ini(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876436), cbEolTxd.SelectedIndex.ToString());
-		ini.write_ini(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876420), cbFormatTxd.SelectedIndex.ToString());
-		ini.write_ini(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876400), cbFormatRxd.SelectedIndex.ToString());
+		ini.WriteValue(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876455), cbPort.SelectedIndex.ToString());
+		ini.WriteValue(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876436), cbEolTxd.SelectedIndex.ToString());
+		ini.WriteValue(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876420), cbFormatTxd.SelectedIndex.ToString());
+		ini.WriteValue(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876400), cbFormatRxd.SelectedIndex.ToString());
 		string mode = SessionState.ModelName;
 		if (mode == ResourceStrings.GetString(1342877205) || mode == ResourceStrings.GetString(1342877182))
 		{
-			ini.write_ini(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876396), cbBaud.SelectedIndex.ToString());
-			ini.write_ini(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876372), cbDataBits.SelectedIndex.ToString());
-			ini.write_ini(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876357), cbParity.SelectedIndex.ToString());
-			ini.write_ini(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876336), cbStopBits.SelectedIndex.ToString());
-			ini.write_ini(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876321), cbFlow.SelectedIndex.ToString());
-			ini.write_ini(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876311), cbTimeout.SelectedIndex.ToString());
+			ini.WriteValue(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876396), cbBaud.SelectedIndex.ToString());
+			ini.WriteValue(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876372), cbDataBits.SelectedIndex.ToString());
+			ini.WriteValue(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876357), cbParity.SelectedIndex.ToString());
+			ini.WriteValue(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876336), cbStopBits.SelectedIndex.ToString());
+			ini.WriteValue(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876321), cbFlow.SelectedIndex.ToString());
+			ini.WriteValue(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876311), cbTimeout.SelectedIndex.ToString());
 		}
 		string mode2 = SessionState.ModelName;
 		if (mode2 != ResourceStrings.GetString(1342877182))
 		{
 			return;
 		}
-		ini.write_ini(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876281), cbTarget.SelectedIndex.ToString());
-		ini.write_ini(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876276), cbCtrlCode.SelectedIndex.ToString());
-		ini.write_ini(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876258), cbDataCode.SelectedIndex.ToString());
-		ini.write_ini(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876246), cbEolCode.SelectedIndex.ToString());
+		ini.WriteValue(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876281), cbTarget.SelectedIndex.ToString());
+		ini.WriteValue(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876276), cbCtrlCode.SelectedIndex.ToString());
+		ini.WriteValue(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876258), cbDataCode.SelectedIndex.ToString());
+		ini.WriteValue(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876246), cbEolCode.SelectedIndex.ToString());
 	}
 
 	private void tmiHWName_Click(object sender, EventArgs e)
@@ -835,10 +837,9 @@ public sealed class ConverterForm : Form
 		text += ResourceStrings.GetString(1342876505);
 		text += SessionState.Website;
 		AboutDialog aboutDlg = new AboutDialog();
-		aboutDlg.dlg_bitmap(SessionState.Logo);
-		aboutDlg.dlg_style(AboutDialogStyle.Information);
-		aboutDlg.dlg_text(text);
-		aboutDlg.dlg_link(ResourceStrings.GetString(1342876109));
+		aboutDlg.SetVersionDisplayMode(VersionDisplayMode.MajorMinorBuildRevision);
+		aboutDlg.SetInfoText(text);
+		aboutDlg.SetLinkUrl(ResourceStrings.GetString(1342876109));
 		((Form)aboutDlg).ShowDialog((IWin32Window)(object)this);
 	}
 
@@ -881,7 +882,7 @@ public sealed class ConverterForm : Form
 		btTxd = null;
 		intTxd = 0;
 		tbxTxd.Clear();
-		port.clear_txdbuf();
+		port.ClearOutputBuffer();
 		update_monitor();
 		Cursor.Current = Cursors.Default;
 	}
@@ -893,7 +894,7 @@ public sealed class ConverterForm : Form
 		intRxd = 0;
 		tbxRxd.Clear();
 		strbldr.Length = 0;
-		port.clear_rxdbuf();
+		port.ClearInputBuffer();
 		update_monitor();
 		Cursor.Current = Cursors.Default;
 	}
@@ -975,8 +976,8 @@ public sealed class ConverterForm : Form
 		if (cbRun.Checked)
 		{
 			string text = cbPort.Text;
-			port.set_portid(int.Parse(text.Substring(3)));
-			bool blPortOK = port.comm_port_exists();
+			port.PortNumber(int.Parse(text.Substring(3)));
+			bool blPortOK = port.Open();
 			if (blPortOK)
 			{
 				blRunning = true;
@@ -984,8 +985,8 @@ public sealed class ConverterForm : Form
 				// Checking cbMonitor turns on echo through cbMonitor_CheckedChanged, so data shows
 				// live as soon as the loop starts.
 				cbMonitor.Checked = true;
-				port.clear_txdbuf();
-				port.clear_rxdbuf();
+				port.ClearOutputBuffer();
+				port.ClearInputBuffer();
 				string mode = SessionState.ModelName;
 				if (mode == ResourceStrings.GetString(1342876533) || mode == ResourceStrings.GetString(1342877205))
 				{
@@ -1005,7 +1006,7 @@ public sealed class ConverterForm : Form
 		else if (blRunning)
 		{
 			blRunning = false;
-			port.close_comm_port();
+			port.Close();
 			init_controls_action();
 			cbCodeEnable.Checked = false;
 			cbMonitor.Checked = false;
