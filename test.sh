@@ -15,7 +15,7 @@ while [ ! -e "$COM_PORTS/COM2" ]; do sleep 0.1; done
 runner=${NUGET_PACKAGES:-$HOME/.nuget/packages}/nunit.consolerunner/3.22.0/tools/nunit3-console.exe
 status=0
 for t in ConverterForm My Part3 Part4; do
-	mono "$runner" --inprocess --noresult --work "$COM_PORTS" "tests/$t.Tests/bin/Debug/net48/$t.Tests.dll" | tee -a "$COM_PORTS/log" || status=1
+	mono "$runner" --inprocess --work "$COM_PORTS" "tests/$t.Tests/bin/Debug/net48/$t.Tests.dll" | tee -a "$COM_PORTS/log" || status=1
 done
 # the closing line: all runs' counts together
 sed -n 's/.*Test Count: [0-9]*, Passed: \([0-9]*\), Failed: \([0-9]*\).*/\1 \2/p' "$COM_PORTS/log" |

@@ -93,6 +93,12 @@ public class ConverterFormTests
 		Assert.AreEqual(3, Get<ComboBox>("cbEolTxd").SelectedIndex);
 		Assert.AreEqual(2, Get<ComboBox>("cbFormatRxd").SelectedIndex);
 		Assert.AreEqual(5, Get<ComboBox>("cbBaud").SelectedIndex);
+		string dir = Environment.GetEnvironmentVariable("COM_PORTS");
+		Environment.SetEnvironmentVariable("COM_PORTS", null);
+		TearDown();
+		form = Start();
+		Environment.SetEnvironmentVariable("COM_PORTS", dir);
+		Assert.AreEqual(1, Get<ComboBox>("cbPort").Items.Count, "no port opens: the no-port entry alone");
 	}
 
 	[Test]
