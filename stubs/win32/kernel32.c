@@ -225,9 +225,10 @@ static speed_t speed_of(int baud)
 	return (speed_t)-1;
 }
 
-static void set_line(int fd, int line, int on)
+/* Raises or drops a modem line; fails (non-zero) where the device has none, as a pty */
+static int set_line(int fd, int line, int on)
 {
-	ioctl(fd, on ? TIOCMBIS : TIOCMBIC, &line);
+	return ioctl(fd, on ? TIOCMBIS : TIOCMBIC, &line);
 }
 
 int SetCommState(intptr_t h, const DCB *dcb)
@@ -365,7 +366,7 @@ int EscapeCommFunction(intptr_t h, int func)
 	int fd = fd_of(h), line = func <= 4 ? TIOCM_RTS : TIOCM_DTR;
 	if (fd < 0 || func < 3 || func > 6)
 		return 0;
-	return ioctl(fd, func % 2 ? TIOCMBIS : TIOCMBIC, &line) == 0;
+	return set_line(fd, line, func % 2) == 0;
 }
 
 int GetCommModemStatus(intptr_t h, int *status)
