@@ -1,7 +1,6 @@
 using System;
 using System.Diagnostics;
 using System.IO;
-using System.Linq;
 using System.Reflection;
 using System.Text;
 using System.Windows.Forms;
@@ -162,7 +161,7 @@ public class ConverterFormTests
 		Get<Button>("btClrRxd").PerformClick();
 		Assert.AreEqual("", box.Text);
 		Assert.AreEqual(0, Get<int>("intRxd"));
-		Assert.AreEqual(0, Get<System.Text.StringBuilder>("strbldr").Length);
+		Assert.AreEqual(0, Get<StringBuilder>("strbldr").Length);
 	}
 
 	[Test]
