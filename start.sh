@@ -4,7 +4,7 @@
 # and runs it under Mono, on the current display or under Xvfb where there is none.
 set -e
 cd "$(dirname "$0")"
-[ -n "$DISPLAY" ] || exec xvfb-run -a "$0" "$@"
+[ -n "$DISPLAY" ] || exec xvfb-run -a -s "-screen 0 1280x1024x24 -noreset" "$0" "$@"
 if [ "$1" = example ]; then
 	project=example/Example.vbproj program=example/bin/Debug/net48/Example.exe
 else

@@ -3,7 +3,7 @@
 # socat pty pair as the device: $COM_PORTS/COM1 is the port, $COM_PORTS/COM2 its far side.
 set -eo pipefail
 cd "$(dirname "$0")"
-[ -n "$DISPLAY" ] || exec xvfb-run -a "$0" "$@"
+[ -n "$DISPLAY" ] || exec xvfb-run -a -s "-screen 0 1280x1024x24 -noreset" "$0" "$@"
 dotnet build SerialTerminal.slnx -v q -nologo
 COM_PORTS=$(mktemp -d)
 export COM_PORTS
