@@ -1,17 +1,13 @@
-Imports System.Collections
 Imports System.IO
 Imports System.Windows.Forms
 
 ''' <summary>
 ''' The library parts that the program does not reach, each used once: FileDialogs,
-''' CountdownForm, RegistrationForm and SerialConnection. A dialog left open closes itself after
-''' five seconds, as cancelled.
+''' CountdownForm, RegistrationForm and SerialConnection.
 ''' </summary>
 Module Example
 
     Sub Main()
-        CancelDialogsLeftOpen()
-
         Console.WriteLine("Open: " & FileDialogs.ShowOpenFileDialog("Open a file", "", "", ""))
         Dim several As String() = FileDialogs.ShowOpenMultipleFiles("Open files", "", "")
         Console.WriteLine("Open several: " & If(several Is Nothing, "(cancelled)", String.Join(", ", several)))
@@ -36,20 +32,6 @@ Module Example
         Else
             Console.WriteLine("COM1 does not open")
         End If
-    End Sub
-
-    Private Sub CancelDialogsLeftOpen()
-        Dim opened As New Hashtable()
-        Dim timer As New Timer With {.Interval = 500}
-        AddHandler timer.Tick, Sub()
-                                   For Each form As Form In New ArrayList(Application.OpenForms)
-                                       If form.Modal AndAlso Not opened.ContainsKey(form) Then opened(form) = Date.Now
-                                       If form.Modal AndAlso Date.Now - CDate(opened(form)) > TimeSpan.FromSeconds(5) Then
-                                           form.DialogResult = DialogResult.Cancel
-                                       End If
-                                   Next
-                               End Sub
-        timer.Start()
     End Sub
 
 End Module
