@@ -6,6 +6,7 @@ internal static class Program
 	[STAThread]
 	private static void Main()
 	{
-		Application.Run(new ConverterForm());
+		// Modal: Mono's nested DoEvents in comm_monitor takes the quit that would end Application.Run.
+		new ConverterForm().ShowDialog();
 	}
 }
