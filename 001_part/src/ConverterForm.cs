@@ -841,6 +841,7 @@ public sealed class ConverterForm : Form
 		aboutDlg.SetInfoText(text);
 		aboutDlg.SetLinkUrl(ResourceStrings.GetString(1342876109));
 		((Form)aboutDlg).ShowDialog((IWin32Window)(object)this);
+		aboutDlg.Dispose();
 	}
 
 	private void tbTxdopen_Click(object sender, EventArgs e)
