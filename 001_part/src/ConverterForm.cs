@@ -194,7 +194,7 @@ public sealed class ConverterForm : Form
 
 	private CheckBox cbSignal2;
 
-	private Panel panel1;
+	private Panel pnSetting;
 
 	private ToolStripMenuItem tmiHWName;
 
@@ -844,7 +844,7 @@ public sealed class ConverterForm : Form
 		aboutDlg.Dispose();
 	}
 
-	private void tbTxdopen_Click(object sender, EventArgs e)
+	private void btConvTxd_Click(object sender, EventArgs e)
 	{
 		Cursor.Current = Cursors.WaitCursor;
 		btTxd = str2byte(tbxTxd.Text, cbFormatTxd.SelectedIndex);
@@ -877,7 +877,7 @@ public sealed class ConverterForm : Form
 		Cursor.Current = Cursors.Default;
 	}
 
-	private void tmiTxdClear_Click(object sender, EventArgs e)
+	private void btClrTxd_Click(object sender, EventArgs e)
 	{
 		Cursor.Current = Cursors.WaitCursor;
 		btTxd = null;
@@ -888,7 +888,7 @@ public sealed class ConverterForm : Form
 		Cursor.Current = Cursors.Default;
 	}
 
-	private void tmiRxdClear_Click(object sender, EventArgs e)
+	private void btClrRxd_Click(object sender, EventArgs e)
 	{
 		Cursor.Current = Cursors.WaitCursor;
 		btRxd = null;
@@ -1203,11 +1203,11 @@ public sealed class ConverterForm : Form
 		lbParity = new System.Windows.Forms.Label();
 		cbBaud = new System.Windows.Forms.ComboBox();
 		cbSignal2 = new System.Windows.Forms.CheckBox();
-		panel1 = new System.Windows.Forms.Panel();
+		pnSetting = new System.Windows.Forms.Panel();
 		msMainMenu.SuspendLayout();
 		pnCode.SuspendLayout();
 		pnData.SuspendLayout();
-		panel1.SuspendLayout();
+		pnSetting.SuspendLayout();
 		SuspendLayout();
 		System.Windows.Forms.ToolStripItemCollection items = msMainMenu.Items;
 		System.Windows.Forms.ToolStripItem[] value = new System.Windows.Forms.ToolStripItem[2] { miFile, miHelp };
@@ -1300,7 +1300,7 @@ public sealed class ConverterForm : Form
 		btConvTxd.Size = new System.Drawing.Size(60, 23);
 		btConvTxd.TabIndex = 3;
 		btConvTxd.Text = ResourceStrings.GetString(1342875229);
-		btConvTxd.Click += new System.EventHandler(tbTxdopen_Click);
+		btConvTxd.Click += new System.EventHandler(btConvTxd_Click);
 		lbSignalTitle.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D;
 		lbSignalTitle.Location = new System.Drawing.Point(15, 330);
 		lbSignalTitle.Name = ResourceStrings.GetString(1342875210);
@@ -1614,7 +1614,7 @@ public sealed class ConverterForm : Form
 		btClrTxd.Size = new System.Drawing.Size(60, 23);
 		btClrTxd.TabIndex = 4;
 		btClrTxd.Text = ResourceStrings.GetString(1342874265);
-		btClrTxd.Click += new System.EventHandler(tmiTxdClear_Click);
+		btClrTxd.Click += new System.EventHandler(btClrTxd_Click);
 		tbxTxd.BackColor = System.Drawing.SystemColors.Window;
 		tbxTxd.Location = new System.Drawing.Point(16, 75);
 		tbxTxd.MaxLength = int.MaxValue;
@@ -1656,7 +1656,7 @@ public sealed class ConverterForm : Form
 		btClrRxd.Size = new System.Drawing.Size(60, 23);
 		btClrRxd.TabIndex = 15;
 		btClrRxd.Text = ResourceStrings.GetString(1342874265);
-		btClrRxd.Click += new System.EventHandler(tmiRxdClear_Click);
+		btClrRxd.Click += new System.EventHandler(btClrRxd_Click);
 		lbTxdTitle.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D;
 		lbTxdTitle.Location = new System.Drawing.Point(16, 15);
 		lbTxdTitle.Name = ResourceStrings.GetString(1342874158);
@@ -1699,42 +1699,42 @@ public sealed class ConverterForm : Form
 		cbSignal2.Text = ResourceStrings.GetString(1342874005);
 		cbSignal2.TextAlign = System.Drawing.ContentAlignment.MiddleCenter;
 		cbSignal2.CheckedChanged += new System.EventHandler(cbSignal2_CheckedChanged);
-		panel1.Anchor = System.Windows.Forms.AnchorStyles.Top | System.Windows.Forms.AnchorStyles.Bottom | System.Windows.Forms.AnchorStyles.Left;
-		panel1.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D;
-		panel1.Controls.Add(cbRun);
-		panel1.Controls.Add(lbSeparator1);
-		panel1.Controls.Add(lbFlow);
-		panel1.Controls.Add(lbSeparator2);
-		panel1.Controls.Add(cbParity);
-		panel1.Controls.Add(lbTimeout);
-		panel1.Controls.Add(cbDataBits);
-		panel1.Controls.Add(cbStopBits);
-		panel1.Controls.Add(cbSignal1);
-		panel1.Controls.Add(cbSignal2);
-		panel1.Controls.Add(cbFlow);
-		panel1.Controls.Add(lbPort);
-		panel1.Controls.Add(lbSignal1);
-		panel1.Controls.Add(lbSettingTitle);
-		panel1.Controls.Add(lbSignalTitle);
-		panel1.Controls.Add(lbSignal2);
-		panel1.Controls.Add(lbBaud);
-		panel1.Controls.Add(lbDataBits);
-		panel1.Controls.Add(cbPort);
-		panel1.Controls.Add(lbParity);
-		panel1.Controls.Add(cbBaud);
-		panel1.Controls.Add(cbTimeout);
-		panel1.Controls.Add(lbStopBits);
-		panel1.Controls.Add(lbTarget);
-		panel1.Controls.Add(cbTarget);
-		panel1.Location = new System.Drawing.Point(2, 26);
-		panel1.Name = ResourceStrings.GetString(1342873987);
-		panel1.Size = new System.Drawing.Size(175, 550);
-		panel1.TabIndex = 1;
+		pnSetting.Anchor = System.Windows.Forms.AnchorStyles.Top | System.Windows.Forms.AnchorStyles.Bottom | System.Windows.Forms.AnchorStyles.Left;
+		pnSetting.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D;
+		pnSetting.Controls.Add(cbRun);
+		pnSetting.Controls.Add(lbSeparator1);
+		pnSetting.Controls.Add(lbFlow);
+		pnSetting.Controls.Add(lbSeparator2);
+		pnSetting.Controls.Add(cbParity);
+		pnSetting.Controls.Add(lbTimeout);
+		pnSetting.Controls.Add(cbDataBits);
+		pnSetting.Controls.Add(cbStopBits);
+		pnSetting.Controls.Add(cbSignal1);
+		pnSetting.Controls.Add(cbSignal2);
+		pnSetting.Controls.Add(cbFlow);
+		pnSetting.Controls.Add(lbPort);
+		pnSetting.Controls.Add(lbSignal1);
+		pnSetting.Controls.Add(lbSettingTitle);
+		pnSetting.Controls.Add(lbSignalTitle);
+		pnSetting.Controls.Add(lbSignal2);
+		pnSetting.Controls.Add(lbBaud);
+		pnSetting.Controls.Add(lbDataBits);
+		pnSetting.Controls.Add(cbPort);
+		pnSetting.Controls.Add(lbParity);
+		pnSetting.Controls.Add(cbBaud);
+		pnSetting.Controls.Add(cbTimeout);
+		pnSetting.Controls.Add(lbStopBits);
+		pnSetting.Controls.Add(lbTarget);
+		pnSetting.Controls.Add(cbTarget);
+		pnSetting.Location = new System.Drawing.Point(2, 26);
+		pnSetting.Name = ResourceStrings.GetString(1342873987);
+		pnSetting.Size = new System.Drawing.Size(175, 550);
+		pnSetting.TabIndex = 1;
 		base.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None;
 		base.ClientSize = new System.Drawing.Size(754, 578);
 		base.Controls.Add(pnCode);
 		base.Controls.Add(pnData);
-		base.Controls.Add(panel1);
+		base.Controls.Add(pnSetting);
 		base.Controls.Add(msMainMenu);
 		base.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle;
 		base.Icon = (System.Drawing.Icon)resources.GetObject(ResourceStrings.GetString(1342873982));
@@ -1750,7 +1750,7 @@ public sealed class ConverterForm : Form
 		pnCode.ResumeLayout(performLayout: false);
 		pnData.ResumeLayout(performLayout: false);
 		pnData.PerformLayout();
-		panel1.ResumeLayout(performLayout: false);
+		pnSetting.ResumeLayout(performLayout: false);
 		ResumeLayout(performLayout: false);
 		PerformLayout();
 	}
