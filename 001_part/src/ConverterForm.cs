@@ -341,7 +341,7 @@ public sealed class ConverterForm : Form
 	{
 		// Index 0 is the entry with no port, so a real port must be chosen before cbRun or the
 		// signal buttons can be used.
-		bool flag = ((cbPort.SelectedIndex > 0) ? true : false);
+		bool blPortChosen = cbPort.SelectedIndex > 0;
 		string mode = SessionState.ModelName;
 		if (mode == ResourceStrings.GetString(1342877182))
 		{
@@ -350,7 +350,7 @@ public sealed class ConverterForm : Form
 			tmiHWFile.Enabled = !blRunning;
 			tmiHWHelp.Enabled = !blRunning;
 		}
-		cbRun.Enabled = flag;
+		cbRun.Enabled = blPortChosen;
 		cbPort.Enabled = !blRunning;
 		if (mode == ResourceStrings.GetString(1342877205) || mode == ResourceStrings.GetString(1342877182))
 		{
@@ -367,8 +367,8 @@ public sealed class ConverterForm : Form
 		}
 		if (mode == ResourceStrings.GetString(1342877205) || mode == ResourceStrings.GetString(1342877182))
 		{
-			cbSignal1.Enabled = flag;
-			cbSignal2.Enabled = flag;
+			cbSignal1.Enabled = blPortChosen;
+			cbSignal2.Enabled = blPortChosen;
 		}
 		// Sending is possible only while running. The receive format is locked then because live
 		// chunks are already formatted with intRxdFmt.
@@ -395,7 +395,6 @@ public sealed class ConverterForm : Form
 	/// </summary>
 	private void comm_monitor()
 	{
-		long num = 10000000L / port.BaudRate();
 		while (blRunning)
 		{
 			Application.DoEvents();
@@ -448,8 +447,10 @@ public sealed class ConverterForm : Form
 			{
 				return null;
 			}
-			for (txd = txd.Replace(ResourceStrings.GetString(1342876505), ResourceStrings.GetString(1342876496)); 0 < txd.IndexOf(ResourceStrings.GetString(1342876488)); txd = txd.Replace(ResourceStrings.GetString(1342876488), ResourceStrings.GetString(1342876496)))
+			txd = txd.Replace(ResourceStrings.GetString(1342876505), ResourceStrings.GetString(1342876496));
+			while (0 < txd.IndexOf(ResourceStrings.GetString(1342876488)))
 			{
+				txd = txd.Replace(ResourceStrings.GetString(1342876488), ResourceStrings.GetString(1342876496));
 			}
 			txd = txd.Trim();
 			string[] array = txd.Split(' ');
@@ -477,8 +478,10 @@ public sealed class ConverterForm : Form
 			{
 				return null;
 			}
-			for (txd = txd.Replace(ResourceStrings.GetString(1342876505), ResourceStrings.GetString(1342876496)); 0 < txd.IndexOf(ResourceStrings.GetString(1342876488)); txd = txd.Replace(ResourceStrings.GetString(1342876488), ResourceStrings.GetString(1342876496)))
+			txd = txd.Replace(ResourceStrings.GetString(1342876505), ResourceStrings.GetString(1342876496));
+			while (0 < txd.IndexOf(ResourceStrings.GetString(1342876488)))
 			{
+				txd = txd.Replace(ResourceStrings.GetString(1342876488), ResourceStrings.GetString(1342876496));
 			}
 			string[] array2 = txd.Split(' ');
 			int num2 = byte2int(array2);
@@ -675,7 +678,7 @@ public sealed class ConverterForm : Form
 	{
 		if (ctrl.InvokeRequired)
 		{
-			Invoke((Delegate)new SetTextDelegate(update_ctrl), ctrl, txt);
+			Invoke(new SetTextDelegate(update_ctrl), ctrl, txt);
 			return;
 		}
 		ctrl.Text = txt;
@@ -686,7 +689,7 @@ public sealed class ConverterForm : Form
 	{
 		if (tbox.InvokeRequired)
 		{
-			Invoke((Delegate)new AppendTextDelegate(update_tbox), tbox, txt);
+			Invoke(new AppendTextDelegate(update_tbox), tbox, txt);
 			return;
 		}
 		// Follows the same thread rule as update_ctrl. AppendText adds to the end without
@@ -696,8 +699,8 @@ public sealed class ConverterForm : Form
 
 	private void ConverterForm_Load(object sender, EventArgs e)
 	{
-		fntNormal = new Font(((Control)this).Font.Name, ((Control)this).Font.Size, FontStyle.Regular);
-		fntBold = new Font(((Control)this).Font.Name, ((Control)this).Font.Size, FontStyle.Bold);
+		fntNormal = new Font(Font.Name, Font.Size, FontStyle.Regular);
+		fntBold = new Font(Font.Name, Font.Size, FontStyle.Bold);
 		chrHex80 = Convert.ToString('\u0080');
 		init_comm_controls();
 		try
@@ -719,8 +722,7 @@ public sealed class ConverterForm : Form
 				cbFlow.SelectedIndex = int.Parse(ini.ReadValue(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876321), ResourceStrings.GetString(1342876444)));
 				cbTimeout.SelectedIndex = int.Parse(ini.ReadValue(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876311), ResourceStrings.GetString(1342876289)));
 			}
-			string mode2 = SessionState.ModelName;
-			if (mode2 == ResourceStrings.GetString(1342877182))
+			if (mode == ResourceStrings.GetString(1342877182))
 			{
 				cbTarget.SelectedIndex = int.Parse(ini.ReadValue(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876281), ResourceStrings.GetString(1342876444)));
 				cbCtrlCode.SelectedIndex = int.Parse(ini.ReadValue(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876276), ResourceStrings.GetString(1342876444)));
@@ -736,13 +738,11 @@ public sealed class ConverterForm : Form
 
 	private void ConverterForm_FormClosing(object sender, FormClosingEventArgs e)
 	{
-		string text;
 		// The confirmation is shown unless blCloseOK is set. Cancel keeps the form open and skips
 		// saving.
 		if (!blCloseOK)
 		{
-			text = ResourceStrings.GetString(1342876230);
-			DialogResult dialogResult = MessageBox.Show(text, ResourceStrings.GetString(1342876185), MessageBoxButtons.OKCancel, MessageBoxIcon.Asterisk);
+			DialogResult dialogResult = MessageBox.Show(ResourceStrings.GetString(1342876230), ResourceStrings.GetString(1342876185), MessageBoxButtons.OKCancel, MessageBoxIcon.Asterisk);
 			if (dialogResult == DialogResult.Cancel)
 			{
 				e.Cancel = true;
@@ -768,8 +768,7 @@ public sealed class ConverterForm : Form
 			ini.WriteValue(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876321), cbFlow.SelectedIndex.ToString());
 			ini.WriteValue(ResourceStrings.GetString(1342876458), ResourceStrings.GetString(1342876311), cbTimeout.SelectedIndex.ToString());
 		}
-		string mode2 = SessionState.ModelName;
-		if (mode2 != ResourceStrings.GetString(1342877182))
+		if (mode != ResourceStrings.GetString(1342877182))
 		{
 			return;
 		}
@@ -802,14 +801,13 @@ public sealed class ConverterForm : Form
 
 	private void tmiReadme_Click(object sender, EventArgs e)
 	{
-		string text = Application.StartupPath + ResourceStrings.GetString(1342876182);
-		if (File.Exists(text))
+		string path = Application.StartupPath + ResourceStrings.GetString(1342876182);
+		if (File.Exists(path))
 		{
-			Process.Start(text);
+			Process.Start(path);
 			return;
 		}
-		string text2 = ResourceStrings.GetString(1342876164);
-		MessageBox.Show(text2, ResourceStrings.GetString(1342876185), MessageBoxButtons.OK, MessageBoxIcon.Asterisk);
+		MessageBox.Show(ResourceStrings.GetString(1342876164), ResourceStrings.GetString(1342876185), MessageBoxButtons.OK, MessageBoxIcon.Asterisk);
 	}
 
 	private void tmiWebsite_Click(object sender, EventArgs e)
@@ -825,10 +823,9 @@ public sealed class ConverterForm : Form
 
 	private void tmiInfo_Click(object sender, EventArgs e)
 	{
-		string text = string.Empty;
-		text = text + ResourceStrings.GetString(1342876076) + SessionState.ModelName;
+		string text = ResourceStrings.GetString(1342876076) + SessionState.ModelName;
 		text += ResourceStrings.GetString(1342876505);
-		text = text + ResourceStrings.GetString(1342876055) + SessionState.Developer;
+		text += ResourceStrings.GetString(1342876055) + SessionState.Developer;
 		text += ResourceStrings.GetString(1342876505);
 		text += ResourceStrings.GetString(1342876505);
 		text += ResourceStrings.GetString(1342876026);
@@ -840,7 +837,7 @@ public sealed class ConverterForm : Form
 		aboutDlg.SetVersionDisplayMode(VersionDisplayMode.MajorMinorBuildRevision);
 		aboutDlg.SetInfoText(text);
 		aboutDlg.SetLinkUrl(ResourceStrings.GetString(1342876109));
-		((Form)aboutDlg).ShowDialog((IWin32Window)(object)this);
+		aboutDlg.ShowDialog(this);
 		aboutDlg.Dispose();
 	}
 
@@ -976,8 +973,7 @@ public sealed class ConverterForm : Form
 		}
 		if (cbRun.Checked)
 		{
-			string text = cbPort.Text;
-			port.PortNumber(int.Parse(text.Substring(3)));
+			port.PortNumber(int.Parse(cbPort.Text.Substring(3)));
 			bool blPortOK = port.Open();
 			if (blPortOK)
 			{
@@ -1209,17 +1205,13 @@ public sealed class ConverterForm : Form
 		pnData.SuspendLayout();
 		pnSetting.SuspendLayout();
 		SuspendLayout();
-		System.Windows.Forms.ToolStripItemCollection items = msMainMenu.Items;
-		System.Windows.Forms.ToolStripItem[] value = new System.Windows.Forms.ToolStripItem[2] { miFile, miHelp };
-		items.AddRange(value);
+		msMainMenu.Items.AddRange(new System.Windows.Forms.ToolStripItem[] { miFile, miHelp });
 		msMainMenu.Location = new System.Drawing.Point(0, 0);
 		msMainMenu.Name = ResourceStrings.GetString(1342875845);
 		msMainMenu.Size = new System.Drawing.Size(754, 26);
 		msMainMenu.TabIndex = 0;
 		msMainMenu.Text = ResourceStrings.GetString(1342875845);
-		System.Windows.Forms.ToolStripItemCollection dropDownItems = miFile.DropDownItems;
-		System.Windows.Forms.ToolStripItem[] value2 = new System.Windows.Forms.ToolStripItem[7] { tmiHWName, tmiHWFile, toolStripSeparator1, tmiHWConfig, tmiHWHelp, toolStripSeparator2, miExit };
-		dropDownItems.AddRange(value2);
+		miFile.DropDownItems.AddRange(new System.Windows.Forms.ToolStripItem[] { tmiHWName, tmiHWFile, toolStripSeparator1, tmiHWConfig, tmiHWHelp, toolStripSeparator2, miExit });
 		miFile.Name = ResourceStrings.GetString(1342875828);
 		miFile.Size = new System.Drawing.Size(85, 22);
 		miFile.Text = ResourceStrings.GetString(1342875813);
@@ -1251,9 +1243,7 @@ public sealed class ConverterForm : Form
 		miExit.Size = new System.Drawing.Size(191, 22);
 		miExit.Text = ResourceStrings.GetString(1342875535);
 		miExit.Click += new System.EventHandler(tmiExit_Click);
-		System.Windows.Forms.ToolStripItemCollection dropDownItems2 = miHelp.DropDownItems;
-		System.Windows.Forms.ToolStripItem[] value3 = new System.Windows.Forms.ToolStripItem[3] { miReadme, miWebsite, miInfo };
-		dropDownItems2.AddRange(value3);
+		miHelp.DropDownItems.AddRange(new System.Windows.Forms.ToolStripItem[] { miReadme, miWebsite, miInfo });
 		miHelp.Name = ResourceStrings.GetString(1342875516);
 		miHelp.Size = new System.Drawing.Size(75, 22);
 		miHelp.Text = ResourceStrings.GetString(1342875501);
