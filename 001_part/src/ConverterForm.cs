@@ -246,12 +246,12 @@ public sealed class ConverterForm : Form
 		cbFormatRxd.Items.Add(ResourceStrings.GetString(1342877302));
 		cbFormatRxd.Items.Add(ResourceStrings.GetString(1342877267));
 		cbFormatRxd.SelectedIndex = 0;
-		Font font = new Font(ResourceStrings.GetString(1342877244), 9f);
-		cbFormatTxd.Font = font;
-		cbFormatRxd.Font = font;
-		Font font2 = new Font(ResourceStrings.GetString(1342877223), 9f);
-		tbxTxd.Font = font2;
-		tbxRxd.Font = font2;
+		Font listFont = new Font(ResourceStrings.GetString(1342877244), 9f);
+		cbFormatTxd.Font = listFont;
+		cbFormatRxd.Font = listFont;
+		Font boxFont = new Font(ResourceStrings.GetString(1342877223), 9f);
+		tbxTxd.Font = boxFont;
+		tbxRxd.Font = boxFont;
 		string mode = SessionState.ModelName;
 		if (mode == ResourceStrings.GetString(1342877205) || mode == ResourceStrings.GetString(1342877182))
 		{
@@ -330,9 +330,9 @@ public sealed class ConverterForm : Form
 			cbEolCode.Items.Add(ResourceStrings.GetString(1342876553));
 			cbEolCode.Items.Add(ResourceStrings.GetString(1342876539));
 			cbEolCode.SelectedIndex = 0;
-			cbCtrlCode.Font = font;
-			cbDataCode.Font = font;
-			cbEolCode.Font = font;
+			cbCtrlCode.Font = listFont;
+			cbDataCode.Font = listFont;
+			cbEolCode.Font = listFont;
 		}
 		init_controls_action();
 	}
@@ -413,17 +413,17 @@ public sealed class ConverterForm : Form
 			// handler and closed the port.
 			if (port.InputQueueLength() > 0 && blRunning)
 			{
-				byte[] array = port.ReadAvailable();
-				string txd = byte2str(array, intRxdFmt, eol: true);
+				byte[] received = port.ReadAvailable();
+				string rxd = byte2str(received, intRxdFmt, eol: true);
 				if (blEcho)
 				{
-					update_tbox(tbxRxd, txd);
+					update_tbox(tbxRxd, rxd);
 				}
 				// strbldr keeps every received chunk even when echo is off; btRefreshRxd and
 				// cbMonitor_CheckedChanged reload the box from it.
-				strbldr.Append(txd);
+				strbldr.Append(rxd);
 				blRxd = true;
-				intRxd += byte2int(array);
+				intRxd += byte2int(received);
 			}
 			update_monitor();
 		}
@@ -453,16 +453,16 @@ public sealed class ConverterForm : Form
 				txd = txd.Replace(ResourceStrings.GetString(1342876488), ResourceStrings.GetString(1342876496));
 			}
 			txd = txd.Trim();
-			string[] array = txd.Split(' ');
-			int num = byte2int(array);
-			result = new byte[num];
-			for (int j = 0; j < num; j++)
+			string[] tokens = txd.Split(' ');
+			int count = byte2int(tokens);
+			result = new byte[count];
+			for (int j = 0; j < count; j++)
 			{
 				try
 				{
 					// A token Convert.ToByte rejects still takes its slot, as 0. For example "1F"
 					// gives 31, while "ZZ", an empty token or "100" (256, overflow) give 0.
-					result[j] = Convert.ToByte(array[j], 16);
+					result[j] = Convert.ToByte(tokens[j], 16);
 				}
 				catch
 				{
@@ -483,16 +483,16 @@ public sealed class ConverterForm : Form
 			{
 				txd = txd.Replace(ResourceStrings.GetString(1342876488), ResourceStrings.GetString(1342876496));
 			}
-			string[] array2 = txd.Split(' ');
-			int num2 = byte2int(array2);
-			result = new byte[num2];
-			for (int i = 0; i < num2; i++)
+			string[] tokens = txd.Split(' ');
+			int count = byte2int(tokens);
+			result = new byte[count];
+			for (int i = 0; i < count; i++)
 			{
 				try
 				{
 					// The same rule holds in base 10: "255" gives 255, while "256" overflows and
 					// gives 0.
-					result[i] = Convert.ToByte(array2[i], 10);
+					result[i] = Convert.ToByte(tokens[i], 10);
 				}
 				catch
 				{
@@ -507,20 +507,20 @@ public sealed class ConverterForm : Form
 			{
 				return null;
 			}
-			int num3 = txd.Length;
-			result = new byte[num3];
-			for (int k = 0; k < num3; k++)
+			int count = txd.Length;
+			result = new byte[count];
+			for (int k = 0; k < count; k++)
 			{
-				string text = txd.Substring(k, 1);
+				string character = txd.Substring(k, 1);
 				// chrHex80 is the placeholder byte2str writes for unprintable bytes; it is read
 				// back here as 0.
-				if (text == chrHex80)
+				if (character == chrHex80)
 				{
 					result[k] = 0;
 					continue;
 				}
 				// Encoding.ASCII replaces any character above 127 with '?' (63).
-				byte[] bytes = Encoding.ASCII.GetBytes(text);
+				byte[] bytes = Encoding.ASCII.GetBytes(character);
 				result[k] = bytes[0];
 			}
 			break;
@@ -535,13 +535,13 @@ public sealed class ConverterForm : Form
 
 	private string byte2str(byte[] rxd, int format, bool eol)
 	{
-		int num = byte2int(rxd);
-		if (num == 0)
+		int count = byte2int(rxd);
+		if (count == 0)
 		{
 			return string.Empty;
 		}
 		StringBuilder stringBuilder = new StringBuilder();
-		int num2 = 0;
+		int column = 0;
 		switch (format)
 		{
 		case 0:
@@ -550,40 +550,40 @@ public sealed class ConverterForm : Form
 				// The column counter resumes at strbldr.Length % 50 so a live chunk continues the
 				// line already shown. Each hex byte counts as 3 columns, so from column 0 a line
 				// break follows every 16th byte (16 * 3 = 48).
-				num2 = strbldr.Length % 50;
+				column = strbldr.Length % 50;
 			}
-			for (int j = 0; j < num; j++)
+			for (int j = 0; j < count; j++)
 			{
 				stringBuilder.Append(strHexValues[rxd[j]] + ResourceStrings.GetString(1342876496));
-				num2 += 3;
-				if (48 <= num2)
+				column += 3;
+				if (48 <= column)
 				{
 					stringBuilder.Append(ResourceStrings.GetString(1342876505));
-					num2 = 0;
+					column = 0;
 				}
 			}
 			break;
 		case 1:
 			if (eol)
 			{
-				num2 = strbldr.Length % 50;
+				column = strbldr.Length % 50;
 			}
-			for (int k = 0; k < num; k++)
+			for (int k = 0; k < count; k++)
 			{
 				stringBuilder.Append(strDecValues[rxd[k]] + ResourceStrings.GetString(1342876496));
 				// Decimal bytes count as 4 columns, so from column 0 a break follows every 12th
 				// byte (12 * 4 = 48).
-				num2 += 4;
-				if (48 <= num2)
+				column += 4;
+				if (48 <= column)
 				{
 					stringBuilder.Append(ResourceStrings.GetString(1342876505));
-					num2 = 0;
+					column = 0;
 				}
 			}
 			break;
 		case 2:
 			// ASCII output is never broken into lines.
-			for (int i = 0; i < num; i++)
+			for (int i = 0; i < count; i++)
 			{
 				stringBuilder.Append(strASCIIValues[rxd[i]]);
 			}
@@ -640,16 +640,16 @@ public sealed class ConverterForm : Form
 	/// </summary>
 	private byte[] byte_resize(byte[] src, int newbytes)
 	{
-		byte[] array = new byte[newbytes];
+		byte[] resized = new byte[newbytes];
 		if (src.Length <= newbytes)
 		{
-			Array.Copy(src, array, src.Length);
+			Array.Copy(src, resized, src.Length);
 		}
 		else
 		{
-			Array.Copy(src, array, newbytes);
+			Array.Copy(src, resized, newbytes);
 		}
-		return array;
+		return resized;
 	}
 
 	private int byte2int(byte[] bytes)
@@ -901,24 +901,24 @@ public sealed class ConverterForm : Form
 	{
 		if (byte2int(btTxd) != 0)
 		{
-			byte[] array = btTxd;
-			int num = byte2int(array);
+			byte[] data = btTxd;
+			int count = byte2int(data);
 			switch (cbEolTxd.SelectedIndex)
 			{
 			case 1:
 				// cbEolTxd index 1 adds CR (13), 2 adds LF (10) and 3 adds CR LF; index 0 sends
 				// btTxd unchanged.
-				array = byte_resize(array, num + 1);
-				array[num] = 13;
+				data = byte_resize(data, count + 1);
+				data[count] = 13;
 				break;
 			case 2:
-				array = byte_resize(array, num + 1);
-				array[num] = 10;
+				data = byte_resize(data, count + 1);
+				data[count] = 10;
 				break;
 			case 3:
-				array = byte_resize(array, num + 2);
-				array[num] = 13;
-				array[num + 1] = 10;
+				data = byte_resize(data, count + 2);
+				data[count] = 13;
+				data[count + 1] = 10;
 				break;
 			case 0:
 				break;
@@ -928,12 +928,12 @@ public sealed class ConverterForm : Form
 			// sends in one call.
 			if (btTxdBuffer == null)
 			{
-				btTxdBuffer = array;
+				btTxdBuffer = data;
 				return;
 			}
-			int num2 = byte2int(btTxdBuffer);
-			btTxdBuffer = byte_resize(btTxdBuffer, num2 + byte2int(array));
-			array.CopyTo(btTxdBuffer, num2);
+			int queued = byte2int(btTxdBuffer);
+			btTxdBuffer = byte_resize(btTxdBuffer, queued + byte2int(data));
+			data.CopyTo(btTxdBuffer, queued);
 		}
 	}
 
