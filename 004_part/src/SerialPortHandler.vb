@@ -436,8 +436,8 @@ Partial Public NotInheritable Class SerialPortHandler
     End Function
 
     Public Function ReadAvailable() As Byte()
-        Dim bytesToRead As Int32 = 0
-        Dim ret As Int32 = ClearCommError(Me.hPort, bytesToRead, Me.cs)
+        Dim dummy As Int32 = 0
+        Dim ret As Int32 = ClearCommError(Me.hPort, dummy, Me.cs)
         If ret = 0 Then
             Return Nothing
         Else
@@ -478,7 +478,7 @@ Partial Public NotInheritable Class SerialPortHandler
     End Function
 
     Public Function ClearOutputBuffer() As Boolean
-        Dim ret As Int32 = PurgeComm(Me.hPort, 4)
+        Dim ret As Int32 = PurgeComm(Me.hPort, PURGE_TXCLEAR)
         If ret <> 0 Then
             Return True
         Else
@@ -487,7 +487,7 @@ Partial Public NotInheritable Class SerialPortHandler
     End Function
 
     Public Function ClearInputBuffer() As Boolean
-        Dim ret As Int32 = PurgeComm(Me.hPort, 8)
+        Dim ret As Int32 = PurgeComm(Me.hPort, PURGE_RXCLEAR)
         If ret <> 0 Then
             Return True
         Else
@@ -495,31 +495,31 @@ Partial Public NotInheritable Class SerialPortHandler
         End If
     End Function
 
-    Private Sub SetMode(value As ControlLine, flag As Int32)
-        Dim chosen As Int32 = CType(value, Int32) * 2
-        If chosen = 0 Then
-            chosen = 1
+    Private Sub SetMode(line As ControlLine, value As Int32)
+        Dim mask As Int32 = CType(line, Int32) * 2
+        If mask = 0 Then
+            mask = 1
         End If
-        Dim LOC As Int32 = chosen + chosen * 2
+        Dim fieldMask As Int32 = mask + mask * 2
 
-        Select Case value
+        Select Case line
             Case ControlLine.DtrControl, ControlLine.RtsControl
-                Me.dcb.Flags = Me.dcb.Flags And Not LOC
+                Me.dcb.Flags = Me.dcb.Flags And Not fieldMask
 
-                Select Case flag
+                Select Case value
                     Case 1
-                        Me.dcb.Flags = Me.dcb.Flags Or chosen
+                        Me.dcb.Flags = Me.dcb.Flags Or mask
                     Case 2
-                        Me.dcb.Flags = Me.dcb.Flags Or chosen * 2
+                        Me.dcb.Flags = Me.dcb.Flags Or mask * 2
                     Case 3
-                        Me.dcb.Flags = Me.dcb.Flags Or LOC
+                        Me.dcb.Flags = Me.dcb.Flags Or fieldMask
                     Case Else
                 End Select
             Case Else
-                If flag = 0 Then
-                    Me.dcb.Flags = Me.dcb.Flags And Not chosen
+                If value = 0 Then
+                    Me.dcb.Flags = Me.dcb.Flags And Not mask
                 Else
-                    Me.dcb.Flags = Me.dcb.Flags Or chosen
+                    Me.dcb.Flags = Me.dcb.Flags Or mask
                 End If
         End Select
     End Sub
