@@ -243,18 +243,18 @@ Public NotInheritable Class SerialConnection
     '''    False    Failed
     ''' </returns>
     Public Function Open() As Boolean
-        Dim EncodedString As String
+        Dim portName As String
         Dim Success(3) As Integer
-        Dim Flags As Integer
+        Dim i As Integer
 
         If (Me._port <= 0) Then   ' if not valid port, return error.
             Return False
         End If
 
-        EncodedString = "COM" + Me._port.ToString
+        portName = "COM" + Me._port.ToString
 
         ' Open COM port by getting back read\write handle.
-        Me._portHandle = CreateFile(EncodedString, (COMMAND_HANDLE.GENERIC_READ Or COMMAND_HANDLE.GENERIC_WRITE), 0, 0, COMMAND_HANDLE.OPEN_EXISTING, 0, IntPtr.Zero)
+        Me._portHandle = CreateFile(portName, (COMMAND_HANDLE.GENERIC_READ Or COMMAND_HANDLE.GENERIC_WRITE), 0, 0, COMMAND_HANDLE.OPEN_EXISTING, 0, IntPtr.Zero)
 
         If (Me._portHandle.ToInt32() = COMMAND_HANDLE.INVALID_HANDLE_VALUE) Then
             Return False
@@ -279,8 +279,8 @@ Public NotInheritable Class SerialConnection
 
 
         ' Check to see if any failures occurred...
-        For Flags = 0 To 3
-            If (Success(Flags) = 0) Then
+        For i = 0 To 3
+            If (Success(i) = 0) Then
                 ' something wrong. return error.
                 Me.Close()
                 Return False
@@ -309,12 +309,12 @@ Public NotInheritable Class SerialConnection
     '''   True if close successful, false if failed
     ''' </returns>
     Public Function Close() As Boolean
-        Dim ErrorNum As Integer
+        Dim result As Integer
 
         ' Close "handle" to control access to this COMM port.
-        ErrorNum = CloseHandle(Me._portHandle)
+        result = CloseHandle(Me._portHandle)
 
-        If (ErrorNum <> 0) Then
+        If (result <> 0) Then
             Return True
         Else
             Return False
@@ -345,16 +345,16 @@ Public NotInheritable Class SerialConnection
     Public Function Write(ByVal data As Byte()) As Boolean
         Dim ByteToWrite As Integer
         Dim BytesWrote As Integer
-        Dim ErrorNum As Integer
+        Dim result As Integer
 
         ' Do not assume null terminated string...
         ByteToWrite = data.Length
 
         ' Default, don't know if it will succeed.
-        ErrorNum = WriteFile(Me._portHandle, data, ByteToWrite, BytesWrote, 0)
+        result = WriteFile(Me._portHandle, data, ByteToWrite, BytesWrote, 0)
 
         ' Make sure port wrote to didn't fail..
-        If (ErrorNum <> 0 AndAlso ByteToWrite = BytesWrote) Then
+        If (result <> 0 AndAlso ByteToWrite = BytesWrote) Then
             Return True
         Else
             Return False
@@ -369,9 +369,9 @@ Public NotInheritable Class SerialConnection
     ''' </returns>
     Public Function ReadAvailableBytes() As Byte()
         Dim status As Integer
-        Dim totalBytes As Integer
+        Dim errors As Integer
 
-        status = ClearCommError(Me._portHandle, totalBytes, Me._commStatus)
+        status = ClearCommError(Me._portHandle, errors, Me._commStatus)
 
         ' Make sure we got it. Return result.
         If (status = 0) Then
@@ -391,7 +391,7 @@ Public NotInheritable Class SerialConnection
     Public Function ReadBytes(ByVal bytesToRead As Integer) As Byte()
         Dim data As Byte()
         Dim status As Integer
-        Dim readError As Integer
+        Dim bytesRead As Integer
 
         ' If no characters on port then return a null string.
         If (bytesToRead <= 0) Then
@@ -399,10 +399,10 @@ Public NotInheritable Class SerialConnection
         End If
 
         data = New Byte(bytesToRead - 1) {}
-        status = ReadFile(Me._portHandle, data, bytesToRead, readError, 0)
+        status = ReadFile(Me._portHandle, data, bytesToRead, bytesRead, 0)
 
         ' Make sure port read from didn't fail..
-        If (status <> 0 AndAlso bytesToRead = readError) Then
+        If (status <> 0 AndAlso bytesToRead = bytesRead) Then
             Return data
         Else
             Return Nothing
@@ -444,10 +444,10 @@ Public NotInheritable Class SerialConnection
     '''  False    The call failed
     ''' </returns>
     Public Function IsClearToSend() As Boolean
-        Dim modemStatus As Integer
+        Dim result As Integer
 
-        modemStatus = PurgeComm(Me._portHandle, PURGE_FLAGS.PURGE_TXCLEAR)
-        If (modemStatus <> 0) Then
+        result = PurgeComm(Me._portHandle, PURGE_FLAGS.PURGE_TXCLEAR)
+        If (result <> 0) Then
             Return True
         Else
             Return False
@@ -462,10 +462,10 @@ Public NotInheritable Class SerialConnection
     '''   False    The call failed
     ''' </returns>
     Public Function IsDataSetReady() As Boolean
-        Dim modemStatus As Integer
+        Dim result As Integer
 
-        modemStatus = PurgeComm(Me._portHandle, PURGE_FLAGS.PURGE_RXCLEAR)
-        If (modemStatus <> 0) Then
+        result = PurgeComm(Me._portHandle, PURGE_FLAGS.PURGE_RXCLEAR)
+        If (result <> 0) Then
             Return True
         Else
             Return False
