@@ -29,7 +29,7 @@ Partial Public NotInheritable Class AboutDialog
 
     Private _assembly As Assembly
     Private _library As String = String.Empty
-    Private _infoType As VersionDisplayMode = VersionDisplayMode.MajorMinorBuildRevision
+    Private _versionDisplayMode As VersionDisplayMode = VersionDisplayMode.MajorMinorBuildRevision
     Private _info As String = String.Empty
     Private _uri As String = String.Empty
 
@@ -83,7 +83,7 @@ Partial Public NotInheritable Class AboutDialog
     ''' Sets the version report format
     ''' </summary>
     Public Sub SetVersionDisplayMode(ByVal mode As VersionDisplayMode)
-        Me._infoType = mode
+        Me._versionDisplayMode = mode
     End Sub
 
     ''' <summary>
@@ -133,7 +133,7 @@ Partial Public NotInheritable Class AboutDialog
         Dim appVersion As Version
         appVersion = Me._assembly.GetName().Version
 
-        Select Case Me._infoType
+        Select Case Me._versionDisplayMode
             Case VersionDisplayMode.MajorMinor
                 Me.labelVersion.Text = appVersion.Major.ToString() + "." + appVersion.Minor.ToString()
             Case VersionDisplayMode.MajorMinorBuild
