@@ -6,7 +6,7 @@ Imports System.Resources
 <Global.Microsoft.VisualBasic.HideModuleNameAttribute(), _
  Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
  Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Resources.Tools.StronglyTypedResourceBuilder", "4.0.0.0")> _
-Friend Module Resources2
+Friend Module Multi_Lang
 
     Private resourceMan As Global.System.Resources.ResourceManager
 
@@ -17,7 +17,7 @@ Friend Module Resources2
     '''</summary>
     Friend Function GetResourceManager() As Global.System.Resources.ResourceManager
         If Object.ReferenceEquals(resourceMan, Nothing) Then
-            Dim temp As Global.System.Resources.ResourceManager = New Global.System.Resources.ResourceManager("Multi_Lang", GetType(Resources2).Assembly)
+            Dim temp As Global.System.Resources.ResourceManager = New Global.System.Resources.ResourceManager("Multi_Lang", GetType(Multi_Lang).Assembly)
             resourceMan = temp
         End If
         Return resourceMan
