@@ -1,6 +1,6 @@
 Partial Public NotInheritable Class SerialPortHandler
 
-    ' device control block flags, as SetMode sets them (flag = value * 2, Binary = 1)
+    ' device control block flags, as SetMode sets them (mask = line * 2, Binary = 1)
     Private Enum ControlLine
         Binary = 0
         Parity = 1
